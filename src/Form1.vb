@@ -33,7 +33,7 @@ Public Class Form1
         NeuronViewer.Rows = AppSetting("PatternHeight")
 
         'Load in our source image
-        SourcePatterns = Bitmap.FromFile(IO.Path.GetDirectoryName(System.Windows.Forms.Application.ExecutablePath) & "\" & AppSetting("SourcePatterns"))
+        SourcePatterns = Bitmap.FromFile(IO.Path.Combine(IO.Path.GetDirectoryName(System.Windows.Forms.Application.ExecutablePath), AppSetting("SourcePatterns")))
 
         'Find out how many images we have
         SourcePatternColumns = (SourcePatterns.Width - 1) / (NeuronViewer.Columns + 1)
