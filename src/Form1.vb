@@ -257,21 +257,23 @@ Public Class Form1
         formGraphics.CopyFromScreen(PointToScreen(New Point(rect.Left, rect.Top)), New Point(0, 0), New Size(rect.Width, rect.Height))
         formGraphics.Dispose()
 
-        Dim SnapshotPath As String = IO.Path.GetDirectoryName(Application.ExecutablePath) & "\Snapshots\"
+        Dim SnapshotPath As String = IO.Path.Combine(IO.Path.GetDirectoryName(Application.ExecutablePath), "Snapshots")
 
         If IO.Directory.Exists(SnapshotPath) = False Then
             IO.Directory.CreateDirectory(SnapshotPath)
         End If
 
         Dim PreviousSnapshotFiles As String() = IO.Directory.GetFiles(SnapshotPath)
+        Array.Sort(PreviousSnapshotFiles)
 
         Dim NextSnapshotNumber As Integer
 
         If PreviousSnapshotFiles.Length = 0 Then
             NextSnapshotNumber = 1
         Else
-            ' Numbering continues from the last name returned by GetFiles. If that name lacks the
-            ' prefix, the number stays 0. If the rest of the name is not numeric, CInt throws.
+            ' Numbering continues from the last name in sorted order, the highest zero-padded
+            ' number. If that name lacks the prefix, the number stays 0. If the rest of the name is
+            ' not numeric, CInt throws.
             Dim MostRecentSnapshot As String = IO.Path.GetFileName(PreviousSnapshotFiles(PreviousSnapshotFiles.Length - 1))
             If MostRecentSnapshot.StartsWith(SnapshotPrefix) = True Then
                 MostRecentSnapshot = MostRecentSnapshot.Substring(SnapshotPrefix.Length)
@@ -281,7 +283,7 @@ Public Class Form1
         End If
 
         ' Save the screenshot to the snapshot folder. 
-        SnapshotPath = SnapshotPath & SnapshotPrefix & NextSnapshotNumber.ToString("00000000") & ".png"
+        SnapshotPath = IO.Path.Combine(SnapshotPath, SnapshotPrefix & NextSnapshotNumber.ToString("00000000") & ".png")
 
         bmp.Save(SnapshotPath, Imaging.ImageFormat.Png)
         DoSnapshot.Visible = True
