@@ -59,7 +59,7 @@ Public Class NeuronViewer
                 Panel.Top = CInt(Row * (Height - 1))
 
                 BaseColor = ForNeuron.Dendrites(Row * Columns + Column).Expectation
-                BaseColor = (BaseColor + 1) / 2 * 255
+                BaseColor = (1 - BaseColor) / 2 * 255
                 Panel.BackColor = Color.FromArgb(CInt(BaseColor), _
                                                  CInt(BaseColor), _
                                                  CInt(BaseColor))
