@@ -89,4 +89,156 @@ Public Class FormTests
         Assert.True(Closed.IsDisposed)
     End Sub
 
+    <Fact>
+    Public Sub PatternShowsThatPatternOfTheSheet()
+        Using Form = ShowForm()
+            Form.PatternNumber.Value = 5
+            Assert.Equal(SheetPattern(5), Board(Form))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NoiseMovesEachPixelByAtMostItsShareOf256()
+        Using Form = ShowForm()
+            Form.NoiseLevel.Value = 20
+            Form.PatternNumber.Value = 2
+            Dim Noisy = Board(Form), Pure = SheetPattern(2)
+            Assert.NotEqual(Pure, Noisy)
+            For I As Integer = 0 To Pure.Length - 1
+                Assert.InRange(Noisy(I), Pure(I) - 52, Pure(I) + 52)
+            Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ClickingAPixelTogglesItBetweenBlackAndWhite()
+        Using Form = ShowForm()
+            Dim Pixel As Control = Form.InputPixelPanel.Controls(7)
+            Dim Click = GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            For Each Expected In {Color.Black, Color.White}
+                Click.Invoke(Pixel, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+                Assert.Equal(Expected.ToArgb(), Pixel.BackColor.ToArgb())
+            Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LingerFeedsTheBoardToTheBankAndMarksTheBestMatch()
+        Using Form = ShowForm()
+            Form.PatternNumber.Value = 7
+            Dim Viewers = Form.NeuronList.Controls.OfType(Of NeuronViewer).ToList()
+            Dim Before = Viewers.Select(Function(Viewer) Cells(Viewer)).ToList()
+            Form.DoStep.PerformClick()
+            Assert.Equal("Steps taken: 1", Form.StepsTakenLabel.Text)
+            Dim Winner = Viewers.Single(Function(Viewer) Viewer.BackColor = Color.Red)
+            ' The winner's cells, +1 black and -1 white, each move toward the board's shade.
+            Dim Target = Board(Form), Old = Before(Viewers.IndexOf(Winner)), Now = Cells(Winner)
+            For I As Integer = 0 To Target.Length - 1
+                Assert.True(Math.Abs(Now(I) - Target(I)) <= Math.Abs(Old(I) - Target(I)))
+            Next
+            Assert.NotEqual(Old, Now)
+        End Using
+    End Sub
+
+    Private Function Cells(ByVal Viewer As NeuronViewer) As Integer()
+        Return Viewer.DendritesPanel.Controls.Cast(Of Control).Select(Function(Cell) CInt(Cell.BackColor.R)).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub RandomPatchShowsOneOfTheFirstPatternsAndStepsOnIt()
+        Using Form = ShowForm()
+            Form.MaxSampleImages.Value = 3
+            For Steps As Integer = 1 To 10
+                Form.DoNextPatch.PerformClick()
+                Assert.InRange(Form.PatternNumber.Value, 1D, 3D)
+                Assert.Equal(SheetPattern(CInt(Form.PatternNumber.Value)), Board(Form))
+                Assert.Equal("Steps taken: " & Steps, Form.StepsTakenLabel.Text)
+            Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub KeepGoingStepsUntilUnchecked()
+        Using Form = ShowForm()
+            Form.AutoStep.Checked = True
+            Dim Deadline = Date.Now.AddSeconds(20)
+            Do While Form.StepsTakenLabel.Text = "Steps taken: 0" OrElse Form.StepsTakenLabel.Text = "Steps taken: 1"
+                Assert.True(Date.Now < Deadline)
+                Application.DoEvents()
+            Loop
+            Form.AutoStep.Checked = False
+            Dim Stopped = Form.StepsTakenLabel.Text
+            For I As Integer = 1 To 50
+                Application.DoEvents()
+                Threading.Thread.Sleep(2)
+            Next
+            Assert.Equal(Stopped, Form.StepsTakenLabel.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BrainwashForgetsEveryConfidenceAndTheSteps()
+        Using Form = ShowForm()
+            Form.DoStep.PerformClick()
+            Form.DoStep.PerformClick()
+            Dim Confidences = Function() Form.NeuronList.Controls.OfType(Of NeuronViewer).Select(Function(Viewer) CInt(Viewer.ConfidenceLevel.BackColor.R)).ToList()
+            Assert.DoesNotContain(255, Confidences())
+            Form.DoBrainwash.PerformClick()
+            Assert.Equal("Steps taken: 0", Form.StepsTakenLabel.Text)
+            Assert.All(Confidences(), Sub(Level) Assert.Equal(255, Level))
+        End Using
+    End Sub
+
+    ''' <summary>The shade of a viewer's box: +1 black, -1 white.</summary>
+    Private Function Shade(ByVal Value As Single) As Integer
+        Return CInt(255 - 255 * ((Value + 1.0) / 2))
+    End Function
+
+    <Fact>
+    Public Sub ViewersShowExpectationsMatchAndConfidenceAndTheBestInRed()
+        Dim Bank As New NeuronBank(25, 2)
+        Bank.Inputs.AddRange(Enumerable.Repeat(1.0F, 25))
+        Bank.Neurons(0).Dendrites.ForEach(Sub(Dendrite) Dendrite.Expectation = 0.6)
+        Dim Viewers = Bank.Neurons.Select(Function(Neuron) New NeuronViewer(Neuron)).ToList()
+        For Each Stepped In {False, True}
+            If Stepped Then
+                Bank.Ponder()
+                Viewers.ForEach(Sub(Viewer) Viewer.UpdateDisplay())
+            End If
+            For Each Neuron In Bank.Neurons
+                Dim Shown = Cells(Viewers(Neuron.ListIndex - 1))
+                For I As Integer = 0 To 24
+                    Assert.InRange(Shown(I), Shade(Neuron.Dendrites(I).Expectation) - 1, Shade(Neuron.Dendrites(I).Expectation) + 1)
+                Next
+            Next
+        Next
+        Assert.Equal(Color.Red, Viewers(0).BackColor)
+        Assert.Equal(Color.DarkGray, Viewers(1).BackColor)
+        For Each Neuron In Bank.Neurons
+            Assert.Equal(Shade(Neuron.MatchStrength), Viewers(Neuron.ListIndex - 1).MatchLevel.BackColor.R)
+            Assert.Equal(CInt(255 - 255 * Neuron.Confidence), Viewers(Neuron.ListIndex - 1).ConfidenceLevel.BackColor.R)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub SnapshotSavesNumberedPicturesOfTheWindowFromTheHighestNumber()
+        Dim Snapshots As String = IO.Path.Combine(Folder, "Snapshots")
+        If IO.Directory.Exists(Snapshots) Then IO.Directory.Delete(Snapshots, True)
+        Using Form = ShowForm()
+            Form.DoSnapshot.PerformClick()
+            Form.DoSnapshot.PerformClick()
+            For Each Number In {1, 2}
+                Using Picture = Image.FromFile(IO.Path.Combine(Snapshots, "Snapshot" & Number.ToString("00000000") & ".png"))
+                    Assert.Equal(Form.ClientSize, Picture.Size)
+                End Using
+            Next
+            For Number As Integer = 3 To 10
+                IO.File.Copy(IO.Path.Combine(Snapshots, "Snapshot00000001.png"), IO.Path.Combine(Snapshots, "Snapshot" & Number.ToString("00000000") & ".png"))
+            Next
+            Form.DoSnapshot.PerformClick()
+            Assert.Equal(11, IO.Directory.GetFiles(Snapshots).Length)
+            Assert.True(IO.File.Exists(IO.Path.Combine(Snapshots, "Snapshot00000011.png")))
+        End Using
+    End Sub
+
 End Class
