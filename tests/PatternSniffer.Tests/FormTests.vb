@@ -14,8 +14,13 @@ Public Class FormTests
         Return Form
     End Function
 
+    ''' <summary>The shade of each cell of a panel: the input board or a viewer's dendrite grid.</summary>
+    Private Function Shades(ByVal Panel As Panel) As Integer()
+        Return Panel.Controls.Cast(Of Control).Select(Function(Cell) CInt(Cell.BackColor.R)).ToArray()
+    End Function
+
     Private Function Board(ByVal Form As Form1) As Integer()
-        Return Form.InputPixelPanel.Controls.Cast(Of Control).Select(Function(Pixel) CInt(Pixel.BackColor.R)).ToArray()
+        Return Shades(Form.InputPixelPanel)
     End Function
 
     ''' <summary>The shades of pattern Number (1-based) on the sheet: 3 across, 5x5 with dividers.</summary>
@@ -127,22 +132,18 @@ Public Class FormTests
         Using Form = ShowForm()
             Form.PatternNumber.Value = 7
             Dim Viewers = Form.NeuronList.Controls.OfType(Of NeuronViewer).ToList()
-            Dim Before = Viewers.Select(Function(Viewer) Cells(Viewer)).ToList()
+            Dim Before = Viewers.Select(Function(Viewer) Shades(Viewer.DendritesPanel)).ToList()
             Form.DoStep.PerformClick()
             Assert.Equal("Steps taken: 1", Form.StepsTakenLabel.Text)
             Dim Winner = Viewers.Single(Function(Viewer) Viewer.BackColor = Color.Red)
             ' The winner's cells, +1 black and -1 white, each move toward the board's shade.
-            Dim Target = Board(Form), Old = Before(Viewers.IndexOf(Winner)), Now = Cells(Winner)
+            Dim Target = Board(Form), Old = Before(Viewers.IndexOf(Winner)), After = Shades(Winner.DendritesPanel)
             For I As Integer = 0 To Target.Length - 1
-                Assert.True(Math.Abs(Now(I) - Target(I)) <= Math.Abs(Old(I) - Target(I)))
+                Assert.True(Math.Abs(After(I) - Target(I)) <= Math.Abs(Old(I) - Target(I)))
             Next
-            Assert.NotEqual(Old, Now)
+            Assert.NotEqual(Old, After)
         End Using
     End Sub
-
-    Private Function Cells(ByVal Viewer As NeuronViewer) As Integer()
-        Return Viewer.DendritesPanel.Controls.Cast(Of Control).Select(Function(Cell) CInt(Cell.BackColor.R)).ToArray()
-    End Function
 
     <Fact>
     Public Sub RandomPatchShowsOneOfTheFirstPatternsAndStepsOnIt()
@@ -206,7 +207,7 @@ Public Class FormTests
                 Viewers.ForEach(Sub(Viewer) Viewer.UpdateDisplay())
             End If
             For Each Neuron In Bank.Neurons
-                Dim Shown = Cells(Viewers(Neuron.ListIndex - 1))
+                Dim Shown = Shades(Viewers(Neuron.ListIndex - 1).DendritesPanel)
                 For I As Integer = 0 To 24
                     Assert.InRange(Shown(I), Shade(Neuron.Dendrites(I).Expectation) - 1, Shade(Neuron.Dendrites(I).Expectation) + 1)
                 Next
