@@ -183,11 +183,11 @@ Public Class Neuron
 
                     If Rnd() > 0.5 Then
 
-                        Dendrite.Expectation += Rnd(0.05) * (1 - Confidence)
+                        Dendrite.Expectation += Rnd() * 0.05F * (1 - Confidence)
 
                     Else
 
-                        Dendrite.Expectation -= Rnd(0.05) * (1 - Confidence)
+                        Dendrite.Expectation -= Rnd() * 0.05F * (1 - Confidence)
 
                     End If
 
@@ -213,11 +213,11 @@ Public Class Neuron
 
         If Rnd(1) > 0.5 Then
 
-            Return Rnd(Degree)
+            Return Rnd() * Degree
 
         Else
 
-            Return -Rnd(Degree)
+            Return -Rnd() * Degree
 
         End If
 

@@ -28,13 +28,18 @@ Public Class LearningTests
     End Sub
 
     <Fact>
-    Public Sub TheEarlierNeuronWinsATieAndALosersConfidenceIsFloored()
-        Dim Bank = NewBank(2, {1})
-        Bank.Neurons(0).Dendrites(0).Expectation = 0.25
-        Bank.Neurons(1).Dendrites(0).Expectation = 0.25
+    Public Sub TheEarlierNeuronWinsATieAndLosersAreFlooredAndNudgedALittle()
+        Dim Bank = NewBank(3, Enumerable.Repeat(1.0F, 25).ToArray())
+        Bank.Neurons(0).Dendrites.ForEach(Sub(Dendrite) Dendrite.Expectation = 1)
+        Bank.Neurons(1).Dendrites.ForEach(Sub(Dendrite) Dendrite.Expectation = 1)
+        Bank.Neurons(2).Dendrites.ForEach(Sub(Dendrite) Dendrite.Expectation = -1)
         Bank.Ponder()
         Assert.Equal(1, Bank.BestMatchIndex)
         Assert.Equal(0.05F, Bank.Neurons(1).Confidence)
+        ' A loser within 0.1 of the best moves by less than 0.05 * (1 - confidence); one further
+        ' off by less than 0.00001 of its scaled change.
+        Assert.All(Bank.Neurons(1).Dendrites, Sub(Dendrite) Assert.InRange(Dendrite.Expectation, 1 - 0.05F * 0.95F, 1.0F))
+        Assert.All(Bank.Neurons(2).Dendrites, Sub(Dendrite) Assert.InRange(Dendrite.Expectation, -1.0F, -1 + 0.00001F))
     End Sub
 
     <Fact>
