@@ -136,8 +136,8 @@ Public Class FormTests
             Form.DoStep.PerformClick()
             Assert.Equal("Steps taken: 1", Form.StepsTakenLabel.Text)
             Dim Winner = Viewers.Single(Function(Viewer) Viewer.BackColor = Color.Red)
-            ' The winner's cells, +1 black and -1 white, each move toward the board's shade.
-            Dim Target = Board(Form), Old = Before(Viewers.IndexOf(Winner)), After = Shades(Winner.DendritesPanel)
+            ' The winner's cells, +1 black and -1 white, each move toward the shade of its input.
+            Dim Target = Board(Form).Select(Function(R) Shade(R / 256.0F * -2 + 1)).ToArray(), Old = Before(Viewers.IndexOf(Winner)), After = Shades(Winner.DendritesPanel)
             For I As Integer = 0 To Target.Length - 1
                 Assert.True(Math.Abs(After(I) - Target(I)) <= Math.Abs(Old(I) - Target(I)))
             Next
