@@ -13,6 +13,12 @@ Public Class Form1
     ''' </summary>
     Dim IgnoreChanges As Boolean = True
 
+    ''' <summary>
+    ''' Set when the user toggles an input pixel, so steps read the board as edited until the
+    ''' next pattern is loaded.
+    ''' </summary>
+    Dim InputEdited As Boolean
+
     Dim m_StepsTaken As Integer
     Private Property StepsTaken() As Integer
         Get
@@ -151,6 +157,7 @@ Public Class Form1
                 CurrentPixel.BackColor = Color.FromArgb(BaseValue, BaseValue, BaseValue)
             Next
         Next
+        InputEdited = False
     End Sub
 
     Private Sub InputPixel_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
@@ -163,11 +170,12 @@ Public Class Form1
         Else
             Pixel.BackColor = Color.White
         End If
+        InputEdited = True
     End Sub
 
     Private Sub DoStep_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DoStep.Click
 
-        LoadCurrentInput()
+        If Not InputEdited Then LoadCurrentInput()
 
         'Populate our neuron bank with the inputs
         Bank.Inputs.Clear()

@@ -116,7 +116,7 @@ Public Class FormTests
     End Sub
 
     <Fact>
-    Public Sub ClickingAPixelTogglesItBetweenBlackAndWhite()
+    Public Sub ClickingAPixelTogglesItBetweenBlackAndWhiteAndLingerReadsTheEdit()
         Using Form = ShowForm()
             Dim Pixel As Control = Form.InputPixelPanel.Controls(7)
             Dim Click = GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
@@ -124,6 +124,11 @@ Public Class FormTests
                 Click.Invoke(Pixel, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
                 Assert.Equal(Expected.ToArgb(), Pixel.BackColor.ToArgb())
             Next
+            ' A step reads the board as edited, not the pattern reloaded from the sheet.
+            Click.Invoke(Pixel, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+            Dim Edited = Board(Form)
+            Form.DoStep.PerformClick()
+            Assert.Equal(Edited, Board(Form))
         End Using
     End Sub
 
