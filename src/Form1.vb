@@ -32,7 +32,7 @@ Public Class Form1
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Randomize(Now.Ticks)
+        Randomize()
 
         'Initialize our neuron viewer dimensions from app.config
         NeuronViewer.Columns = AppSetting("PatternWidth")

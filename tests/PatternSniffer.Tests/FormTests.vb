@@ -38,13 +38,21 @@ Public Class FormTests
 
     <Fact>
     Public Sub StartBuildsTheBoardAndOneViewerANeuronFromTheSettingsAndSheet()
-        Using Form = ShowForm()
-            Assert.Equal("Pattern Sniffer 1.0", Form.Text)
-            Assert.Equal("of 9", Form.TotalPatterns.Text)
-            Assert.Equal(9D, Form.PatternNumber.Maximum)
-            Assert.Equal(25, Form.InputPixelPanel.Controls.Count)
-            Assert.Equal(12, Form.NeuronList.Controls.OfType(Of NeuronViewer).Count())
-        End Using
+        Dim Brains As New List(Of Integer())
+        ' Rnd(-1) puts the generator where a new process has it, so each start is a fresh one.
+        For Each Start In {1, 2}
+            Rnd(-1)
+            Using Form = ShowForm()
+                Assert.Equal("Pattern Sniffer 1.0", Form.Text)
+                Assert.Equal("of 9", Form.TotalPatterns.Text)
+                Assert.Equal(9D, Form.PatternNumber.Maximum)
+                Assert.Equal(25, Form.InputPixelPanel.Controls.Count)
+                Assert.Equal(12, Form.NeuronList.Controls.OfType(Of NeuronViewer).Count())
+                Brains.Add(Form.NeuronList.Controls.OfType(Of NeuronViewer).SelectMany(Function(Viewer) Shades(Viewer.DendritesPanel)).ToArray())
+            End Using
+        Next
+        ' The clock seeds each start, so two starts do not share their neurons.
+        Assert.NotEqual(Brains(0), Brains(1))
     End Sub
 
     <Fact>
