@@ -294,6 +294,7 @@ Public Class Form1
         SnapshotPath = IO.Path.Combine(SnapshotPath, SnapshotPrefix & NextSnapshotNumber.ToString("00000000") & ".png")
 
         bmp.Save(SnapshotPath, Imaging.ImageFormat.Png)
+        bmp.Dispose()
         DoSnapshot.Visible = True
 
     End Sub
