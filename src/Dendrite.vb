@@ -22,8 +22,8 @@ Public Class Dendrite
         End Get
         Set(ByVal Value As Single)
             m_Expectation = Value
-            If (m_Expectation < -1) Then m_Expectation = -1
-            If (m_Expectation > 1) Then m_Expectation = 1
+            If (m_Expectation < Neuron.MinSignal) Then m_Expectation = Neuron.MinSignal
+            If (m_Expectation > Neuron.MaxSignal) Then m_Expectation = Neuron.MaxSignal
         End Set
     End Property
     Public Property Care() As Single
@@ -58,7 +58,7 @@ Public Class Dendrite
 
     Sub Brainwash()
         ' Rnd() is in [0, 1), so expectations start in [-1, 1) with full care.
-        m_Expectation = -1 + (Rnd() * 2)
+        m_Expectation = Neuron.MinSignal + (Rnd() * Neuron.SignalRange)
         m_Care = 1
     End Sub
 End Class

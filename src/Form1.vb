@@ -186,7 +186,7 @@ Public Class Form1
                 Pixel = InputPixels(ColumnIndex + RowIndex * NeuronViewer.Columns)
                 ' This maps R to roughly -1..+1, with black giving +1 and white giving
                 ' 255/256*-2+1 = -0.992.
-                Bank.Inputs.Add(((Pixel.BackColor.R / 256.0F) * -2) + 1)
+                Bank.Inputs.Add(((Pixel.BackColor.R / 256.0F) * -Neuron.SignalRange) + Neuron.MaxSignal)
             Next
         Next
 
