@@ -55,8 +55,8 @@ Public Class NeuronViewer
                 Panel.BackColor = Color.White
                 Panel.Width = Width
                 Panel.Height = Height
-                Panel.Left = 4 + CInt(Column * (Width - 1))
-                Panel.Top = CInt(Row * (Height - 1))
+                Panel.Left = 4 + Column * (Width - 1)
+                Panel.Top = Row * (Height - 1)
 
                 BaseColor = ForNeuron.Dendrites(Row * Columns + Column).Expectation
                 BaseColor = (1 - BaseColor) / 2 * 255
