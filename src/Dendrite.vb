@@ -44,7 +44,7 @@ Public Class Dendrite
             Dim MatchValue As Single = m_Care * (1 - Math.Abs(Value - m_Expectation))
             If (MatchValue < 0) Then
                 'neuron strength is normally maximized at lr = 1/6
-                'therefore May sure that the min strength is -1 at lr = 1/6
+                'therefore make sure that the min strength is -1 at lr = 1/6
                 MatchValue *= ForNeuron.Confidence * 6
             End If
             ' Positive matches come out at most 1/6. Negative ones end up as MatchValue *

@@ -95,8 +95,8 @@ Public Class Form1
                 AddHandler NewPixel.MouseClick, AddressOf InputPixel_MouseClick
                 NewPixel.Width = 10
                 NewPixel.Height = 10
-                ' The -1 on the index shifts the grid left by one pixel. Spacing of Width-1 makes
-                ' neighbouring borders overlap by one pixel.
+                ' The -1 on the index shifts the grid left and up by one cell. Spacing of Width-1
+                ' makes neighbouring borders overlap by one pixel.
                 NewPixel.Left = 20 + ((ColumnIndex - 1) * (NewPixel.Width - 1))
                 NewPixel.Top = 20 + ((RowIndex - 1) * (NewPixel.Height - 1))
                 InputPixels.Add(NewPixel)
